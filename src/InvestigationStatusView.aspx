@@ -5,6 +5,7 @@
 <head>
     <title></title>
 
+     <script language="javascript" src="../Scripts/jquery-1.10.2.min.js"></script>
      <script language="javascript" src="../Scripts/Common.js"></script>
     <link href="../Css/Emr.css" rel="stylesheet" />
     <link href="../cylazas/cylazas.css" type="text/css" rel="stylesheet" />

@@ -1,0 +1,10 @@
+Namespace Cylaza.Mediware.CAS.Core
+
+    Public Class DoctorDto
+        Public Property Salutation As String
+        Public Property DocName As String
+        Public Property DocQualification As String
+        Public Property Speciality As String
+    End Class
+
+End Namespace

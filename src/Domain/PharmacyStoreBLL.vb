@@ -1,0 +1,12 @@
+Namespace Cylaza.Mediware.CAS.Domain
+
+    Public Class PharmacyStoreBLL
+
+        ''' <summary>The database server's clock.</summary>
+        Public Function GetDate() As DateTime
+            Return SqlDataLayer.DataAccess.GetValue("SELECT LOCALTIMESTAMP")
+        End Function
+
+    End Class
+
+End Namespace
