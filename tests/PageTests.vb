@@ -48,9 +48,10 @@ Public Class PageTests
     <Fact>
     Public Sub SaveRemarksMarksTheRowViewedWithItsRemarks()
         Dim doCode As String = AddDoctor(), ptNo As String = AddPatient()
-        AddResult(doCode, ptNo, "UREA", billSerial:="B7")
+        Dim billSerial As String = NewCode("B")
+        AddResult(doCode, ptNo, "UREA", billSerial:=billSerial)
 
-        Dim answer As String = SaveRemarks("type=L", "billSerial=B7", "bmcCount=1", "procCode=UREA", "procCodeSub=UREA", "prSlno=1",
+        Dim answer As String = SaveRemarks("type=L", "billSerial=" & billSerial, "bmcCount=1", "procCode=UREA", "procCodeSub=UREA", "prSlno=1",
                                            "view=Y", "viewRemarks=Seen, normal ", "ViewedDocode=" & doCode, "VscSlno=V1")
 
         Assert.Equal("{""d"":1}", answer)

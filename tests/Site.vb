@@ -73,7 +73,7 @@ Public Module Site
         Return doCode
     End Function
 
-    Public Function AddPatient(Optional name As String = "TEST..PATIENT") As String
+    Public Function AddPatient(Optional name As String = "TEST PATIENT") As String
         Dim ptNo As String = NewCode("").PadLeft(10, "0"c)
         Execute("INSERT INTO patient VALUES ($1, $2, 'Test', 'F', '1990-01-01', '9000000000')", ptNo, name)
         Return ptNo
@@ -88,7 +88,7 @@ Public Module Site
         Execute("INSERT INTO investigation (type, pr_slno, bmc_slno, bmc_cnt, scan_no, pd_code, pdc_desc, tsc_pdcodesub, subpdc_desc, pt_no, docode, vsc_slno, ip_no," &
                 " bmc_ipop, nscode, oucode, prd_date, bmd_date, tsd_checkdate, tsc_checked, abnormal, panic, tdc_doctorview, tsc_rsltinformedpatient)" &
                 " VALUES ($1, $2, $3, 1, $4, $5, 'Proc ' || $5, $6, 'Sub ' || $6, $7, $8, $9, $10, $11, $12, $13, LOCALTIMESTAMP - $14 * interval '1 day'," &
-                " CASE WHEN $3 IS NULL THEN NULL ELSE LOCALTIMESTAMP - $14 * interval '1 day' + interval '1 hour' END," &
+                " CASE WHEN $3::varchar IS NULL THEN NULL ELSE LOCALTIMESTAMP - $14 * interval '1 day' + interval '1 hour' END," &
                 " CASE WHEN $15 = 'Y' THEN LOCALTIMESTAMP - $14 * interval '1 day' + interval '2 hour' END, $15, $16, $17, $18, $19)",
                 type, prSlno, billSerial, scanNo, pdCode, If(subCode, pdCode), ptNo, doCode, visitNo, ipNo, ipop, nsCode, ouCode, daysAgo, checked, abnormal, panic, viewed, informed)
     End Sub
