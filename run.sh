@@ -28,10 +28,10 @@ su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname = 'emr'\"" |
 PGPASSWORD=emr psql -h localhost -U emr -d emr -q -v ON_ERROR_STOP=1 -f db/schema.sql
 
 mkdir -p .run
-if [ -f .run/mono.pid ]; then kill "$(cat .run/mono.pid)" 2>/dev/null || true; fi
-if [ -f .run/nginx.pid ]; then nginx -p "$root/" -c host/nginx.conf -s stop 2>/dev/null || true; sleep 1; fi
+# a site started before, from this or another checkout, gives way
+pkill -f 'fastcgi-mono-server4.exe --applications=' && sleep 2 || true
+pkill -f 'nginx -p .* -c host/nginx.conf' && sleep 1 || true
 setsid fastcgi-mono-server4 --applications=/:"$root/src" --socket=tcp:127.0.0.1:9000 </dev/null >.run/mono.log 2>&1 &
-echo $! >.run/mono.pid
 nginx -p "$root/" -c host/nginx.conf
 for _ in $(seq 120); do
     curl -sf -o /dev/null http://127.0.0.1:8080/EMR/InvestigationStatusView.aspx && break
