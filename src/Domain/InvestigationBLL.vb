@@ -105,7 +105,7 @@ Namespace Cylaza.Mediware.CAS.Domain
 
         ''' <summary>When the last SMS of this type went out for the admission (or else the visit), as dd/MM/yyyy hh:mm:ss tt; "" if none.</summary>
         Public Function GetLatestSMSTime(ByVal type As String, ByVal vscSlno As String, ByVal ipNo As String) As String
-            Dim latest As Object = SqlDataLayer.DataAccess.GetValue(
+            Dim latest As Object = SqlDataLayer.DataAccess.Execute(
                 "SELECT max(sent_on) FROM sms_log WHERE type = @type AND CASE WHEN @ipNo <> '' THEN ip_no = @ipNo ELSE vsc_slno = @vscSlno END",
                 New Npgsql.NpgsqlParameter("type", type), New Npgsql.NpgsqlParameter("ipNo", ipNo), New Npgsql.NpgsqlParameter("vscSlno", vscSlno))
             If IsDBNull(latest) Then Return ""

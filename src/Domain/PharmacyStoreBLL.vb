@@ -4,7 +4,7 @@ Namespace Cylaza.Mediware.CAS.Domain
 
         ''' <summary>The database server's clock.</summary>
         Public Function GetDate() As DateTime
-            Return SqlDataLayer.DataAccess.GetValue("SELECT LOCALTIMESTAMP")
+            Return SqlDataLayer.DataAccess.Execute("SELECT LOCALTIMESTAMP")
         End Function
 
     End Class

@@ -18,19 +18,12 @@ Namespace Cylaza.Mediware.CAS.SqlDataLayer
             Return table
         End Function
 
-        Public Shared Function GetValue(ByVal sql As String, ByVal ParamArray parameters() As Npgsql.NpgsqlParameter) As Object
+        ''' <summary>Runs the SQL; answers the first value of its first row, if any.</summary>
+        Public Shared Function Execute(ByVal sql As String, ByVal ParamArray parameters() As Npgsql.NpgsqlParameter) As Object
             Using connection As New Npgsql.NpgsqlConnection(ConnectionString), command As New Npgsql.NpgsqlCommand(sql, connection)
                 command.Parameters.AddRange(parameters)
                 connection.Open()
                 Return command.ExecuteScalar()
-            End Using
-        End Function
-
-        Public Shared Function Execute(ByVal sql As String, ByVal ParamArray parameters() As Npgsql.NpgsqlParameter) As Integer
-            Using connection As New Npgsql.NpgsqlConnection(ConnectionString), command As New Npgsql.NpgsqlCommand(sql, connection)
-                command.Parameters.AddRange(parameters)
-                connection.Open()
-                Return command.ExecuteNonQuery()
             End Using
         End Function
 
