@@ -39,18 +39,20 @@ function queryValue(name) {
 
 var remarksRow = null, denialUsed = false;
 
-function showRemarks(row) {
-    if (remarksRow != row) {
-        remarksRow = row;
-        denialUsed = false;
-        var keys = ['BillSerial', 'PrSlNo', 'BmcCount', 'ProcCode', 'ProcCodeSub', 'Type'];
-        for (var i = 0; i < keys.length; i++) {
-            $('#hdn' + keys[i] + 'Mast').val($(row).find("input[id='hdn" + keys[i] + "']").val());
-        }
-        $('#hdnScanNog').val($(row).find("input[id='hdnScanNo']").val());
+// A click on a box of another row takes that row's keys.
+function selectRow(row) {
+    remarksRow = row;
+    denialUsed = false;
+    var keys = ['BillSerial', 'PrSlNo', 'BmcCount', 'ProcCode', 'ProcCodeSub', 'Type'];
+    for (var i = 0; i < keys.length; i++) {
+        $('#hdn' + keys[i] + 'Mast').val($(row).find("input[id='hdn" + keys[i] + "']").val());
     }
-    var viewed = $(row).find("input[id='chkViewed']").is(':checked');
-    var informed = $(row).find("input[id='chkInformed']").is(':checked');
+    $('#hdnScanNog').val($(row).find("input[id='hdnScanNo']").val());
+}
+
+function showRemarks() {
+    var viewed = $(remarksRow).find("input[id='chkViewed']").is(':checked');
+    var informed = $(remarksRow).find("input[id='chkInformed']").is(':checked');
     $('#trDoctorView').toggle(viewed);
     $('#trInform').toggle(informed);
     $('#trDenial').toggle(denialUsed);
@@ -108,11 +110,9 @@ $(document).on('click', '#divItemSelection tr[id], #divPendingItemList tr[id]', 
 
 $(document).on('click', "#tblResults input[id='chkViewed'], #tblResults input[id='chkInformed'], #tblResults input[id='chkdenial']", function () {
     var row = $(this).closest('tr')[0];
-    if (this.id == 'chkdenial') {
-        if (remarksRow != row) showRemarks(row);
-        denialUsed = true;
-    }
-    showRemarks(row);
+    if (remarksRow != row) selectRow(row);
+    if (this.id == 'chkdenial') denialUsed = true;
+    showRemarks();
 });
 
 $(document).on('click', '#btnPendingListDropDown', function () {
