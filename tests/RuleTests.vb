@@ -60,14 +60,14 @@ Public Class RuleTests
 
     <Fact>
     Public Sub APatientNumberIsConvertedAndTheirNameFilledIn()
-        Dim doCode As String = AddDoctor(), ptNo As String = AddPatient("ANITA RAO"), otherPtNo As String = AddPatient()
+        Dim doCode As String = AddDoctor(), ptNo As String = AddPatient("ANITA D'SOUZA"), otherPtNo As String = AddPatient()
         AddResult(doCode, ptNo, "MINE")
         AddResult(doCode, otherPtNo, "OTHER")
 
         Dim answer As String = Search("DoCode=" & doCode, "txtPatientID= " & ptNo.TrimStart("0"c) & " ")
 
         Assert.Contains("$('#txtPatientID').val('" & ptNo & "');", answer)
-        Assert.Contains("$('#txtPatientName').val('Anita Rao');", answer)
+        Assert.Contains("$('#txtPatientName').val('Anita D\u0027souza');", answer)
         Assert.Equal("MINE", Listed(answer))
         Assert.Contains("$('#txtPatientID').val('AB12');", Search("DoCode=" & doCode, "txtPatientID= ab12 "))
     End Sub
