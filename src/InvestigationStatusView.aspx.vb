@@ -195,8 +195,6 @@ Partial Class EMR_InvestigationStatusView
                 End If
             End If
 
-            txtPatientName.Value = txtPatientName.Value.Replace("'", "''")
-
             If txtDateFrom.Value <> "" Then
                 If _GenFunction.ConvertToDate(txtDateFrom.Value.Trim(), fDate, "dd/MM/yyyy") = False Then
                     RunScript("ShowError('Warning','Invalid From Date');", False)
@@ -339,7 +337,7 @@ Partial Class EMR_InvestigationStatusView
                             If Not IsDBNull(row("bmc_ipop")) Then
                                 objBuilder.AppendLine("<td><label ID=''>" & IIf(row("bmc_ipop") = "I", "IP", "OP") & "</label></td>")
                             Else
-                                objBuilder.AppendLine("<td><label ID=''>""</label></td>")
+                                objBuilder.AppendLine("<td><label ID=''></label></td>")
                             End If
                             If Not IsDBNull(row("prd_date")) Then
                                 objBuilder.AppendLine("<td style='width:12%' >" & _GenFunction.GetDateString(row("prd_date"), "dd/MM/yyyy hh:mm:ss tt") & "</td>")
@@ -460,7 +458,7 @@ Partial Class EMR_InvestigationStatusView
                         If Not IsDBNull(row("bmc_ipop")) Then
                             objBuilder.AppendLine("<td><label ID=''>" & IIf(row("bmc_ipop") = "I", "IP", "OP") & "</label></td>")
                         Else
-                            objBuilder.AppendLine("<td><label ID=''>""</label></td>")
+                            objBuilder.AppendLine("<td><label ID=''></label></td>")
                         End If
                         objBuilder.AppendLine("<td></td>")
                         objBuilder.AppendLine("<td></td>")
@@ -559,7 +557,7 @@ Partial Class EMR_InvestigationStatusView
                         If Not IsDBNull(row("bmc_ipop")) Then
                             objBuilder.AppendLine("<td><label ID=''>" & IIf(row("bmc_ipop") = "I", "IP", "OP") & "</label></td>")
                         Else
-                            objBuilder.AppendLine("<td><label ID=''>""</label></td>")
+                            objBuilder.AppendLine("<td><label ID=''></label></td>")
                         End If
                         If Not IsDBNull(row("prd_date")) Then
                             objBuilder.AppendLine("<td style='width:12%'>" & _GenFunction.GetDateString(row("prd_date"), "dd/MM/yyyy hh:mm:ss tt") & "</td>")
@@ -820,7 +818,6 @@ Partial Class EMR_InvestigationStatusView
 
             End If
 
-            txtPatientName.Value = txtPatientName.Value.Replace("'", "''")
             If txtDateFrom.Value <> "" Then
                 If _GenFunction.ConvertToDate(txtDateFrom.Value.Trim(), fDate, "dd/MM/yyyy") = False Then
                     RunScript("ShowError('Warning','Invalid From Date');", False)
@@ -855,6 +852,7 @@ Partial Class EMR_InvestigationStatusView
             objBuilder.AppendLine("<th align='left'>Status</th>")
             objBuilder.AppendLine("<th align='left'>Prescribed Date</th>")
             objBuilder.AppendLine("<th align='left'>Billed Date</th>")
+            objBuilder.AppendLine("<th align='left'>Completed Date</th>")
             objBuilder.AppendLine("</tr>")
 
             If dt.Rows.Count > 0 Then
@@ -1029,6 +1027,7 @@ Partial Class EMR_InvestigationStatusView
 
         Catch exp As Exception
             _GenFunction.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & exp.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, exp, "", "")
+            RunScript("ShowError('Error','Failed to Load Results');", False)
         End Try
     End Sub
 

@@ -983,7 +983,7 @@ Namespace ASP
         Public Sub BindDenialReasonLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             Dim container As IDataItemContainer = CType(target.BindingContainer, IDataItemContainer)
-            target.SetDataBoundString(0, Convert.ToString(container.DataItem("PAC_DENAILREM"), CultureInfo.CurrentCulture))
+            target.SetDataBoundString(0, HttpUtility.HtmlEncode(Convert.ToString(container.DataItem("PAC_DENAILREM"), CultureInfo.CurrentCulture)))
         End Sub
 
         <DebuggerNonUserCode()>

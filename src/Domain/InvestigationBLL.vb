@@ -37,7 +37,7 @@ Namespace Cylaza.Mediware.CAS.Domain
             End If
             If Not String.IsNullOrEmpty(ptNo) Then filter("i.pt_no = @ptNo", "ptNo", ptNo)
             If Not String.IsNullOrEmpty(patient) Then filter("i.pt_no = @patient", "patient", patient)
-            If Not String.IsNullOrEmpty(ptName) Then filter("strpos(lower(p.ptc_ptname), lower(@ptName)) > 0", "ptName", ptName.Replace("''", "'"))
+            If Not String.IsNullOrEmpty(ptName) Then filter("strpos(lower(p.ptc_ptname), lower(@ptName)) > 0", "ptName", ptName)
             If fromDate <> Date.MinValue Then filter(dateColumn & " >= @fromDate", "fromDate", fromDate)
             If toDate <> Date.MinValue Then filter(dateColumn & " < @toDate", "toDate", toDate.Date.AddDays(1))
             If Not String.IsNullOrEmpty(nsCode) Then filter("i.nscode = @nsCode", "nsCode", nsCode)
