@@ -23,9 +23,9 @@ Partial Class EMR_InvestigationStatusView
                 cmbStatus.Value = 6
             Else
                 If Request("From") = "RPT" Then
-                    cmbStatus.Value = 0 ' Results View
+                    cmbStatus.Value = 0 ' All Results
                 Else
-                    cmbStatus.Value = 2 ' Results Pending
+                    cmbStatus.Value = 2 ' Result Completed
                 End If
             End If
 
@@ -171,12 +171,12 @@ Partial Class EMR_InvestigationStatusView
         Dim slIndex As Integer = 0
         Dim slsubIndex As Integer = 0
 
-        Dim isMarkedViewduplicate As Boolean = True, isMarkedInformedduplicate As Boolean = True
+        Dim isGroupViewed As Boolean = True, isGroupInformed As Boolean = True
         Dim row As Data.DataRow
-        Dim sting As String
+        Dim strUnviewedGroupStyle As String
         Dim objPatientBLL As New Cylaza.Mediware.CAS.Domain.PatientBLL
-        Dim dttpatient As New Data.DataTable
-        Dim strsearchstring As String
+        Dim dtPatient As New Data.DataTable
+        Dim strUnviewedRowStyle As String
         Dim strDoCode As String
         Try
 
@@ -186,11 +186,11 @@ Partial Class EMR_InvestigationStatusView
                 txtPatientID.Value = objPatient.PatientNumberConvert(txtPatientID.Value.Trim)
                 RunScript("$('#txtPatientID').val('" & System.Web.HttpUtility.JavaScriptStringEncode(txtPatientID.Value) & "');", False)
 
-                dttpatient = objPatientBLL.GetPatientById(txtPatientID.Value, "", "", "", "")
+                dtPatient = objPatientBLL.GetPatientById(txtPatientID.Value, "", "", "", "")
 
-                If dttpatient.Rows.Count > 0 Then
-                    txtPatientName.Value = StrConv(dttpatient.Rows(0)("PTC_PTNAME").ToString().Replace("..", "."), vbProperCase)
-                    hdnPatientName.Value = dttpatient.Rows(0)("FIRSTNAME") & ""
+                If dtPatient.Rows.Count > 0 Then
+                    txtPatientName.Value = StrConv(dtPatient.Rows(0)("PTC_PTNAME").ToString().Replace("..", "."), vbProperCase)
+                    hdnPatientName.Value = dtPatient.Rows(0)("FIRSTNAME") & ""
                     RunScript("$('#txtPatientName').val('" & System.Web.HttpUtility.JavaScriptStringEncode(txtPatientName.Value) & "');", False)
                 End If
             End If
@@ -267,9 +267,9 @@ Partial Class EMR_InvestigationStatusView
             objBuilder.AppendLine("<tbody>")
 
             If Request("From") = "RPT" Then
-                sting = ""
+                strUnviewedGroupStyle = ""
             Else
-                sting = ""
+                strUnviewedGroupStyle = ""
             End If
 
             If dt.Rows.Count > 0 Then
@@ -278,12 +278,12 @@ Partial Class EMR_InvestigationStatusView
                     If (Request("From") = "RPT") Then
 
                         If row("TDC_DOCTORVIEW").ToString() = "No" Then
-                            strsearchstring = "background-color: rgb(159, 217, 253);font-weight: bolder;font-style: italic;"
+                            strUnviewedRowStyle = "background-color: rgb(159, 217, 253);font-weight: bolder;font-style: italic;"
                         Else
-                            strsearchstring = ""
+                            strUnviewedRowStyle = ""
                         End If
                     Else
-                        strsearchstring = ""
+                        strUnviewedRowStyle = ""
                     End If
                     If prvCompositeKey <> row("pd_Code") & "|" & row("pt_no") & "|" & row("bmc_slno").ToString() & "|" & row("bmc_cnt").ToString() Then
                         slIndex = slIndex + 1
@@ -294,18 +294,18 @@ Partial Class EMR_InvestigationStatusView
                             'write the group related entries
                             If prvCompositeKey <> "" Then
                                 If (Request("From") = "RPT") Then
-                                    objBuilder.Replace("[DOCTORVIEW]", IIf(isMarkedViewduplicate = True, "Yes", "<input type='checkbox' id='chkViewed' style='display:none'/>"))
+                                    objBuilder.Replace("[DOCTORVIEW]", IIf(isGroupViewed = True, "Yes", "<input type='checkbox' id='chkViewed' style='display:none'/>"))
                                 Else
-                                    objBuilder.Replace("[DOCTORVIEW]", IIf(isMarkedViewduplicate = True, "Yes", "<input type='checkbox' id='chkViewed' />"))
+                                    objBuilder.Replace("[DOCTORVIEW]", IIf(isGroupViewed = True, "Yes", "<input type='checkbox' id='chkViewed' />"))
                                 End If
-                                objBuilder.Replace("[<STY>]", IIf(isMarkedViewduplicate = True, "", sting))
-                                isMarkedViewduplicate = True
+                                objBuilder.Replace("[<STY>]", IIf(isGroupViewed = True, "", strUnviewedGroupStyle))
+                                isGroupViewed = True
 
-                                objBuilder.Replace("[DOCTORINFORM]", IIf(isMarkedInformedduplicate = True, "Yes", "<input type='checkbox' id='chkInformed' />"))
-                                isMarkedInformedduplicate = True
+                                objBuilder.Replace("[DOCTORINFORM]", IIf(isGroupInformed = True, "Yes", "<input type='checkbox' id='chkInformed' />"))
+                                isGroupInformed = True
                             End If
 
-                            objBuilder.AppendLine("<tr id='tr" & row("BMC_SLNO") & row("pd_code") & "' style='" & strsearchstring & "[<STY>]'  >")
+                            objBuilder.AppendLine("<tr id='tr" & row("BMC_SLNO") & row("pd_code") & "' style='" & strUnviewedRowStyle & "[<STY>]'  >")
 
                             objBuilder.AppendLine("<td><label id='slindx'>" & slIndex & "</label>")
                             objBuilder.AppendLine("<input type='hidden' id='hdnBillSerial' value='" & row("BMC_SLNO") & "' />")
@@ -402,11 +402,11 @@ Partial Class EMR_InvestigationStatusView
 
                             row("Status") = "Sub"
                             If row("TDC_DOCTORVIEW").ToString() <> "Yes" Then
-                                isMarkedViewduplicate = False
+                                isGroupViewed = False
                             End If
 
                             If row("TSC_RSLTINFORMEDPATIENT").ToString() <> "Yes" Then
-                                isMarkedInformedduplicate = False
+                                isGroupInformed = False
                             End If
                         Else
                             row("Status") = "Single"
@@ -414,11 +414,11 @@ Partial Class EMR_InvestigationStatusView
                     Else
                         row("Status") = "Sub"
                         If row("TDC_DOCTORVIEW").ToString() <> "Yes" Then
-                            isMarkedViewduplicate = False
+                            isGroupViewed = False
                         End If
 
                         If row("TSC_RSLTINFORMEDPATIENT").ToString() <> "Yes" Then
-                            isMarkedInformedduplicate = False
+                            isGroupInformed = False
                         End If
                     End If
 
@@ -426,7 +426,7 @@ Partial Class EMR_InvestigationStatusView
 
                     If row("Status") = "Sub" Then
                         slsubIndex = slsubIndex + 1
-                        objBuilder.AppendLine("<tr style='display:none;" & strsearchstring & "' class='tr" & row("BMC_SLNO") & row("pd_code") & "' data-rowsub='Yes'>")
+                        objBuilder.AppendLine("<tr style='display:none;" & strUnviewedRowStyle & "' class='tr" & row("BMC_SLNO") & row("pd_code") & "' data-rowsub='Yes'>")
 
                         objBuilder.AppendLine("<td>")
                         objBuilder.AppendLine("<input type='hidden' id='hdnBillSerial' value='" & row("BMC_SLNO") & "' />")
@@ -524,7 +524,7 @@ Partial Class EMR_InvestigationStatusView
 
                         objBuilder.AppendLine("</tr>")
                     Else 'Single
-                        objBuilder.AppendLine("<tr style='" & strsearchstring & "'>")
+                        objBuilder.AppendLine("<tr style='" & strUnviewedRowStyle & "'>")
 
                         objBuilder.AppendLine("<td><label id='slindx'>" & slIndex & "</label>")
                         objBuilder.AppendLine("<input type='hidden' id='hdnBillSerial' value='" & row("BMC_SLNO") & "' />")
@@ -646,14 +646,14 @@ Partial Class EMR_InvestigationStatusView
 
             If prvCompositeKey <> "" Then
                 If (Request("From") = "RPT") Then
-                    objBuilder.Replace("[DOCTORVIEW]", IIf(isMarkedViewduplicate = True, "Yes", "<input type='checkbox' id='chkViewed' style='display:none'/>"))
+                    objBuilder.Replace("[DOCTORVIEW]", IIf(isGroupViewed = True, "Yes", "<input type='checkbox' id='chkViewed' style='display:none'/>"))
                 Else
-                    objBuilder.Replace("[DOCTORVIEW]", IIf(isMarkedViewduplicate = True, "Yes", "<input type='checkbox' id='chkViewed' />"))
+                    objBuilder.Replace("[DOCTORVIEW]", IIf(isGroupViewed = True, "Yes", "<input type='checkbox' id='chkViewed' />"))
                 End If
 
-                objBuilder.Replace("[DOCTORINFORM]", IIf(isMarkedInformedduplicate = True, "Yes", "<input type='checkbox' id='chkInformed' />"))
+                objBuilder.Replace("[DOCTORINFORM]", IIf(isGroupInformed = True, "Yes", "<input type='checkbox' id='chkInformed' />"))
 
-                objBuilder.Replace("[<STY>]", IIf(isMarkedViewduplicate = True, "", sting))
+                objBuilder.Replace("[<STY>]", IIf(isGroupViewed = True, "", strUnviewedGroupStyle))
             End If
 
             divItemSelection.InnerHtml = objBuilder.ToString()
@@ -727,7 +727,7 @@ Partial Class EMR_InvestigationStatusView
             _hospitalSettingsDto = objSettingsBLL.GetHospitalSettings()
 
             If _hospitalSettingsDto.ReadytoViewSMS = "Y" Then
-                _SysDate = _PharmacyStoreBLL.GetDate() 'daat from server
+                _SysDate = _PharmacyStoreBLL.GetDate() 'date from server
                 SMSResendTimeLimit = _hospitalSettingsDto.SMSResendTimeLimitInHrs
 
                 If SMSResendTimeLimit > 0 Then
@@ -805,7 +805,7 @@ Partial Class EMR_InvestigationStatusView
         Dim prvCompositeKey As String = ""
 
         Dim isAllDoctorViewed As Boolean = False, isAllPatientInformed As Boolean = False
-        Dim isMarkedViewduplicate As Boolean = True, isMarkedInformedduplicate As Boolean = True
+        Dim isGroupViewed As Boolean = True, isGroupInformed As Boolean = True
         Dim row As Data.DataRow
 
         Try
@@ -869,9 +869,9 @@ Partial Class EMR_InvestigationStatusView
                             'write the group related entries
 
                             If prvCompositeKey <> "" Then
-                                isMarkedViewduplicate = True
+                                isGroupViewed = True
 
-                                isMarkedInformedduplicate = True
+                                isGroupInformed = True
                             End If
 
                             objBuilder.AppendLine("<tr id='tr" & row("BMC_SLNO") & row("pd_code") & "'   >")
@@ -907,18 +907,18 @@ Partial Class EMR_InvestigationStatusView
                             If row("TDC_DOCTORVIEW").ToString() <> "No" Then
                                 isAllDoctorViewed = True
                             ElseIf row("TDC_DOCTORVIEW").ToString() <> "Yes" Then
-                                isMarkedViewduplicate = False
+                                isGroupViewed = False
                             End If
                             If row("TSC_RSLTINFORMEDPATIENT").ToString() <> "No" Then
                                 isAllPatientInformed = True
                             ElseIf row("TSC_RSLTINFORMEDPATIENT").ToString() <> "Yes" Then
-                                isMarkedInformedduplicate = False
+                                isGroupInformed = False
                             End If
                             If row("TDC_DOCTORVIEW").ToString() <> "Yes" Then
-                                isMarkedViewduplicate = False
+                                isGroupViewed = False
                             End If
                             If row("TSC_RSLTINFORMEDPATIENT").ToString() <> "Yes" Then
-                                isMarkedInformedduplicate = False
+                                isGroupInformed = False
                             End If
                         Else
                             row("Status") = "Single"
@@ -928,18 +928,18 @@ Partial Class EMR_InvestigationStatusView
                         If row("TDC_DOCTORVIEW").ToString() <> "No" Then
                             isAllDoctorViewed = True
                         ElseIf row("TDC_DOCTORVIEW").ToString() <> "Yes" Then
-                            isMarkedViewduplicate = False
+                            isGroupViewed = False
                         End If
                         If row("TSC_RSLTINFORMEDPATIENT").ToString() <> "No" Then
                             isAllPatientInformed = True
                         ElseIf row("TSC_RSLTINFORMEDPATIENT").ToString() <> "Yes" Then
-                            isMarkedInformedduplicate = False
+                            isGroupInformed = False
                         End If
                         If row("TDC_DOCTORVIEW").ToString() <> "Yes" Then
-                            isMarkedViewduplicate = False
+                            isGroupViewed = False
                         End If
                         If row("TSC_RSLTINFORMEDPATIENT").ToString() <> "Yes" Then
-                            isMarkedInformedduplicate = False
+                            isGroupInformed = False
                         End If
                     End If
                     prvCompositeKey = row("pd_Code") & "|" & row("pt_no") & "|" & row("bmc_slno").ToString() & "|" & row("bmc_cnt").ToString()
