@@ -4,7 +4,6 @@ Partial Class EMR_InvestigationStatusView
     Inherits System.Web.UI.Page
 
 #Region "Page Load"
-    Dim sClinicalUser As String = ""
 
     Protected Sub Page_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Dim _GenFunction As New GenFunction
@@ -165,7 +164,6 @@ Partial Class EMR_InvestigationStatusView
         Dim prvCompositeKey As String = ""
 
         Dim currDate, fDate As DateTime
-        Dim str As String = ""
 
         Dim objBuilder As New Text.StringBuilder
         Dim slIndex As Integer = 0
@@ -177,13 +175,11 @@ Partial Class EMR_InvestigationStatusView
         Dim objPatientBLL As New Cylaza.Mediware.CAS.Domain.PatientBLL
         Dim dtPatient As New Data.DataTable
         Dim strUnviewedRowStyle As String
-        Dim strDoCode As String
         Try
 
             If txtPatientID.Value.Trim.Length > 0 Then
 
-                Dim objPatient As New Cylaza.Mediware.CAS.Domain.PatientBLL
-                txtPatientID.Value = objPatient.PatientNumberConvert(txtPatientID.Value.Trim)
+                txtPatientID.Value = objPatientBLL.PatientNumberConvert(txtPatientID.Value.Trim)
                 RunScript("$('#txtPatientID').val('" & System.Web.HttpUtility.JavaScriptStringEncode(txtPatientID.Value) & "');", False)
 
                 dtPatient = objPatientBLL.GetPatientById(txtPatientID.Value, "", "", "", "")
@@ -211,7 +207,6 @@ Partial Class EMR_InvestigationStatusView
                 RunScript("ShowError('Warning','From Date should be less than or equal to To Date');", False)
                 Return False
             End If
-            strDoCode = Request("Docode")
             If Request("From") = "EMRIP" Then
                 dt = objInvestigationBLL.GetResults(Request("Docode"), txtPatientID.Value.Trim, txtPatientName.Value.Trim, rdoSearchType.SelectedValue, fDate, currDate, cmbStatus.Value, "", "EMRIP", Request("Doclist"), "", Nothing, cmbIPOP.Value, "")
             ElseIf Request("From") = "NSIP" Then
@@ -773,15 +768,13 @@ Partial Class EMR_InvestigationStatusView
         Dim objDAL As New Cylaza.Mediware.CAS.SqlDataLayer.DoctorDAL
         Dim objCriteria As New Cylaza.Mediware.CAS.Core.Criteria
         Dim _GenFunction As New GenFunction
-        Dim retVal As String = ""
 
         Try
 
             objCriteria.Add("DoCode", "=", paramData("DoCode"), "")
             objDtoDoctor = objDAL.GetDoctor(objCriteria)(0)
             If Not objDtoDoctor Is Nothing Then
-                retVal = objDtoDoctor.Salutation.Replace(".", "") & "." & objDtoDoctor.DocName & " " & objDtoDoctor.DocQualification
-                Return retVal
+                Return objDtoDoctor.Salutation.Replace(".", "") & "." & objDtoDoctor.DocName & " " & objDtoDoctor.DocQualification
             End If
             Return Nothing
         Catch exp As Exception
@@ -797,7 +790,6 @@ Partial Class EMR_InvestigationStatusView
         Dim dt As New Data.DataTable
 
         Dim currDate, fDate As DateTime
-        Dim str As String = ""
 
         Dim objBuilder As New Text.StringBuilder
         Dim slIndex As Integer = 0
